@@ -1,0 +1,18 @@
+namespace braneRia.DBStructure.My
+{
+    [global::Microsoft.VisualBasic.HideModuleNameAttribute()]
+    [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
+    [global::Microsoft.VisualBasic.CompilerServices.StandardModuleAttribute()]
+    internal sealed class MySettingsProperty
+    {
+
+        [global::System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")]
+        internal static global::braneRia.DBStructure.My.MySettings Settings
+        {
+            get
+            {
+                return global::braneRia.DBStructure.My.MySettings.Default;
+            }
+        }
+    }
+}
