@@ -12,8 +12,8 @@ Imports System.Text
 Public Class DBProcedures
 
     ''' <summary>
-    ''' The connection string is write-only. It is used only when joining a parent table through a
-    ''' composite foreign key.
+    ''' The connection string is write-only. It is used only when joining a parent table, to read
+    ''' the key columns that the foreign key references.
     ''' </summary>
     Public WriteOnly Property cnnStr As String
         Set(ByVal value As String)
@@ -528,8 +528,7 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                 ' join falls back to the parent table name.
                 dviewParentTables.RowFilter = "PRIMARYTABLE = '" & dviewParentColumns(0)("PRIMARYTABLE").ToString & "' And TableAlias <> ''"
                 ' With more than one parent column, the join conditions come from
-                ' GetParentKeyInformation rather than from the view. This is the only place in the
-                ' class that uses _cnnStr.
+                ' GetParentKeyInformation rather than from the view.
                 If dviewParentColumns.Count > 1 Then
                     'add join to the code when more than one column is added
                     'gets primary table and foreign key details related to multiple column foreign keys
@@ -607,7 +606,7 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                         strFromClause.Append(dviewParentColumns(0)("PRIMARYTABLE"))
                     End If
                     strFromClause.Append(".")
-                    strFromClause.Append(dviewParentColumns(0)("PRIMARYCOLUMN"))
+                    strFromClause.Append(New DBStructure.DBStruct(_cnnStr).GetParentKeyInformation(CType(dview(i)("CONSTRAINT_NAME"), String)).Tables(0).Rows(0)("PrimaryKeyColumn"))
                 End If
 
                 ' filterData records whether a line break was already written after the latest

@@ -197,7 +197,9 @@ Public Class SPGeneratorMenu
                 Else
                     frmMain = New frmSPGenerator(objectNode.cnnStr, objectNode.Name, True, _objSQLServer2005AddIn)
                 End If
-                frmMain.ShowDialog()
+                ' The licence check runs in the constructor; the wizard opens only when it lets
+                ' processing continue.
+                If frmMain.ContinueProcessing Then frmMain.ShowDialog()
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             Finally

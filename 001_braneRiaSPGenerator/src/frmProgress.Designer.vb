@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Public NotInheritable Class frmProgress
+Partial Public NotInheritable Class frmProgress
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.

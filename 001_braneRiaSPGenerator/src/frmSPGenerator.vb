@@ -123,6 +123,7 @@ Public Class frmSPGenerator
         ' used.
         ScriptTables1.table = _table
         ScriptTables1.ConnectionString = _ConnectionString
+        ScriptTables1.IsDemo = LFile1.IsDemo
         ScriptTables1.LoadTables()
 
         'Load Users
@@ -713,7 +714,7 @@ Public Class frmSPGenerator
             objDemo = New Demo()
             objDemo.LFile1 = LFile1
             Dim objDialogResult As DialogResult = objDemo.ShowDialog()
-            If objDialogResult = Windows.Forms.DialogResult.Yes Then
+            If objDialogResult = System.Windows.Forms.DialogResult.Yes Then
                 _Continue = True
             Else
                 _Continue = False
