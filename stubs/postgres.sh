@@ -22,5 +22,5 @@ if ! pg_isready -q 2>/dev/null; then
   runuser -u postgres -- "$bin/pg_ctl" -s -w -D "$data" -l "$data/server.log" \
     -o "-p $PGPORT -k /tmp -c listen_addresses=$PGHOST" start
 fi
-psql -q -v ON_ERROR_STOP=1 -d postgres -c "DROP DATABASE IF EXISTS \"$db\"" -c "CREATE DATABASE \"$db\""
+PGOPTIONS="-c client_min_messages=warning" psql -q -v ON_ERROR_STOP=1 -d postgres -c "DROP DATABASE IF EXISTS \"$db\"" -c "CREATE DATABASE \"$db\""
 psql -q -v ON_ERROR_STOP=1 -d "$db" -f "$here/sqlserver_catalog.sql" -f "$ddl"

@@ -321,9 +321,13 @@ Namespace Infragistics.Win.UltraWinGrid
                 table = CType(DataSource, DataView).Table
                 source = DataSource
             End If
+            ' A new BindingSource clears the view's filter; band 0 keeps it.
+            Dim rowFilter As String = CType(source, DataView).RowFilter
             Dim member As String = ""
             Do
-                Dim band As New UltraGridBand(Me, DisplayLayout.Bands.Count, table, New BindingSource(source, member))
+                Dim binding As New BindingSource(source, member)
+                If member = "" Then binding.Filter = rowFilter
+                Dim band As New UltraGridBand(Me, DisplayLayout.Bands.Count, table, binding)
                 AddHandler band.View.CurrentCellDirtyStateChanged, AddressOf View_CurrentCellDirtyStateChanged
                 AddHandler band.View.CellValueChanged, AddressOf View_CellValueChanged
                 DisplayLayout.Bands.Add(band)
