@@ -60,7 +60,9 @@ Namespace Microsoft.SqlServer.Management.UI.VSIntegration
                 If methodCall.MethodName <> _member Then
                     Return New ReturnMessage(New NotImplementedException(methodCall.MethodName), methodCall)
                 End If
-                Return New ReturnMessage(_answer(methodCall.Args), Nothing, 0, methodCall.LogicalCallContext, methodCall)
+                Dim result As Object = _answer(methodCall.Args)
+                If CType(methodCall.MethodBase, System.Reflection.MethodInfo).ReturnType Is GetType(Void) Then result = Nothing
+                Return New ReturnMessage(result, Nothing, 0, methodCall.LogicalCallContext, methodCall)
             End Function
         End Class
     End Class

@@ -84,13 +84,15 @@ End Module
 
 ''' <summary>
 ''' While it lives, answers the forms that open: each message box is recorded and closed, and
-''' every other form is handed to the answer once.
+''' every other form is handed to the answer once; a failed answer closes its form and fails the
+''' test when the dialogs end.
 ''' </summary>
 Friend NotInheritable Class Dialogs
     Implements IDisposable
 
     Private ReadOnly _timer As New Windows.Forms.Timer With {.Interval = 50}
     Private ReadOnly _answered As New HashSet(Of Form)
+    Private _failure As ExceptionDispatchInfo
     Public ReadOnly Messages As New List(Of String)
 
     Public Sub New(Optional ByVal answer As Action(Of Form) = Nothing)
@@ -102,7 +104,14 @@ Friend NotInheritable Class Dialogs
                                             Messages.Add(CStr(text.GetValue(form)))
                                             form.Close()
                                         ElseIf answer IsNot Nothing Then
-                                            form.BeginInvoke(answer, form)
+                                            form.BeginInvoke(New Action(Sub()
+                                                                            Try
+                                                                                answer(form)
+                                                                            Catch ex As Exception
+                                                                                _failure = If(_failure, ExceptionDispatchInfo.Capture(ex))
+                                                                                form.Close()
+                                                                            End Try
+                                                                        End Sub))
                                         End If
                                     Next
                                 End Sub
@@ -111,5 +120,6 @@ Friend NotInheritable Class Dialogs
 
     Public Sub Dispose() Implements IDisposable.Dispose
         _timer.Dispose()
+        If _failure IsNot Nothing Then _failure.Throw()
     End Sub
 End Class
