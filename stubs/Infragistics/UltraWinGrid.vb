@@ -323,23 +323,32 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             ' A new BindingSource clears the view's filter; band 0 keeps it.
             Dim rowFilter As String = CType(source, DataView).RowFilter
-            Dim member As String = ""
+            Dim binding As New BindingSource(source, "") With {.Filter = rowFilter}
             Do
-                Dim binding As New BindingSource(source, member)
-                If member = "" Then binding.Filter = rowFilter
                 Dim band As New UltraGridBand(Me, DisplayLayout.Bands.Count, table, binding)
-                AddHandler band.View.CurrentCellDirtyStateChanged, AddressOf View_CurrentCellDirtyStateChanged
+                AddHandler band.View.CellContentClick, AddressOf View_CellContentClick
+                AddHandler band.View.CurrentCellChanged, AddressOf View_CurrentCellChanged
                 AddHandler band.View.CellValueChanged, AddressOf View_CellValueChanged
                 DisplayLayout.Bands.Add(band)
                 Controls.Add(band.View)
                 If table.ChildRelations.Count = 0 Then Exit Do
-                source = band.Source
-                member = table.ChildRelations(0).RelationName
-                table = table.ChildRelations(0).ChildTable
+                Dim relation As DataRelation = table.ChildRelations(0)
+                Dim parent As BindingSource = band.Source
+                Dim children As New BindingSource(ChildRows(parent, relation), "")
+                AddHandler parent.CurrentChanged, Sub() children.DataSource = ChildRows(parent, relation)
+                binding = children
+                table = relation.ChildTable
             Loop
             PerformLayout()
             RaiseEvent InitializeLayout(Me, New InitializeLayoutEventArgs(DisplayLayout))
         End Sub
+
+        ''' <summary>The child rows of the parent band's current row.</summary>
+        Private Shared Function ChildRows(ByVal parent As BindingSource, ByVal relation As DataRelation) As DataView
+            Dim current As DataRowView = TryCast(parent.Current, DataRowView)
+            If current Is Nothing Then Return New DataView(relation.ChildTable, "1 = 0", "", DataViewRowState.CurrentRows)
+            Return current.CreateChildView(relation)
+        End Function
 
         ''' <summary>Stacks the shown bands, each as high as the others.</summary>
         Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
@@ -353,11 +362,18 @@ Namespace Infragistics.Win.UltraWinGrid
             Next
         End Sub
 
-        Private Sub View_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As EventArgs)
+        ''' <summary>A click on a check box changes the cell at once.</summary>
+        Private Sub View_CellContentClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
             Dim view As DataGridView = CType(sender, DataGridView)
-            If view.IsCurrentCellDirty AndAlso TypeOf view.CurrentCell Is DataGridViewCheckBoxCell Then
-                view.CommitEdit(DataGridViewDataErrorContexts.Commit)
-            End If
+            If e.RowIndex >= 0 AndAlso TypeOf view(e.ColumnIndex, e.RowIndex) Is DataGridViewCheckBoxCell Then view.EndEdit()
+        End Sub
+
+        ''' <summary>The bands below show the children of the row chosen in a band.</summary>
+        Private Sub View_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs)
+            Dim view As DataGridView = CType(sender, DataGridView)
+            For Each band As UltraGridBand In DisplayLayout.Bands
+                If band.View Is view AndAlso view.CurrentCell IsNot Nothing Then band.Source.Position = view.CurrentCell.RowIndex
+            Next
         End Sub
 
         Private Sub View_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
