@@ -95,7 +95,7 @@ Public Class AddInTests
                    Dim addIn As SQLServer2005AddIn = Connect()
                    Dim factory As ScriptFactory = CType(ServiceCache.ScriptFactory, ScriptFactory)
                    Dim windows As Integer = factory.Windows.Count
-                   Using dialogs As New Dialogs(Sub(form) CType(form, Demo).btnExit.PerformClick())
+                   Using dialogs As New Dialogs(Sub(form) If TypeOf form Is Demo Then CType(form, Demo).btnExit.PerformClick())
                        Dim wizard As New frmSPGenerator("Database=spgen_test;server='" & _server & "';", "spgen_test", False, addIn)
                        Assert.False(wizard.ContinueProcessing)
                        Assert.Equal("Generate Stored Procedures for Database: spgen_test", wizard.Text)
