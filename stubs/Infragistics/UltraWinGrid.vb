@@ -125,17 +125,13 @@ Namespace Infragistics.Win.UltraWinGrid
         Private Function NewViewColumn(ByVal column As UltraGridColumn) As DataGridViewColumn
             Dim viewColumn As DataGridViewColumn
             If IsCheckBox(column) Then
-                Dim checkBox As New DataGridViewCheckBoxColumn
-                If Table.Columns(column.Key).DataType IsNot GetType(Boolean) Then
-                    checkBox.TrueValue = 1
-                    checkBox.FalseValue = 0
-                End If
-                viewColumn = checkBox
+                viewColumn = New DataGridViewCheckBoxColumn With {.CellTemplate = New FlagCell}
             Else
                 viewColumn = New DataGridViewTextBoxColumn
             End If
             viewColumn.Name = column.Key
             viewColumn.DataPropertyName = column.Key
+            viewColumn.ValueType = Table.Columns(column.Key).DataType
             viewColumn.HeaderText = column.Header.Caption
             viewColumn.Visible = Not column.Hidden
             viewColumn.ReadOnly = column.CellActivation = Activation.NoEdit
@@ -159,6 +155,22 @@ Namespace Infragistics.Win.UltraWinGrid
                 viewColumn.ReadOnly = column.CellActivation = Activation.NoEdit
             End If
         End Sub
+    End Class
+
+    ''' <summary>A check box that also shows a 0/1 column: ticked for 1, and it writes 1 or 0 back.</summary>
+    Friend Class FlagCell
+        Inherits DataGridViewCheckBoxCell
+
+        Protected Overrides Function GetValue(ByVal rowIndex As Integer) As Object
+            Dim value As Object = MyBase.GetValue(rowIndex)
+            If TypeOf value Is Integer Then Return CInt(value) <> 0
+            Return value
+        End Function
+
+        Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
+            If ValueType Is GetType(Integer) Then Return If(CBool(formattedValue), 1, 0)
+            Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
+        End Function
     End Class
 
     Public Class ColumnsCollection
@@ -346,7 +358,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>The child rows of the parent band's current row.</summary>
         Private Shared Function ChildRows(ByVal parent As BindingSource, ByVal relation As DataRelation) As DataView
             Dim current As DataRowView = TryCast(parent.Current, DataRowView)
-            If current Is Nothing Then Return New DataView(relation.ChildTable, "1 = 0", "", DataViewRowState.CurrentRows)
+            If current Is Nothing Then Return relation.ChildTable.Clone().DefaultView
             Return current.CreateChildView(relation)
         End Function
 
