@@ -65,7 +65,7 @@ namespace Microsoft.Practices.EnterpriseLibrary.Data
 
         /// <summary>Maps Database, server, User ID and Password; the rest comes from PGHOST,
         /// PGPORT, PGUSER and PGPASSWORD, or local defaults.</summary>
-        internal static string PostgresConnectionString(string sqlServerConnectionString)
+        private static string PostgresConnectionString(string sqlServerConnectionString)
         {
             var given = new DbConnectionStringBuilder { ConnectionString = sqlServerConnectionString };
             string Get(string environment, string fallback, params string[] keys)
@@ -102,12 +102,12 @@ namespace Microsoft.Practices.EnterpriseLibrary.Data
             foreach (string statement in Split(batch, ';', false))
             {
                 Match head = SelectHead.Match(statement);
-                int from = head.Success ? FindWord(statement, "FROM", head.Length) : -1;
                 if (!head.Success)
                 {
                     result.Append(statement);
                     continue;
                 }
+                int from = FindWord(statement, "FROM", head.Length);
                 int end = from < 0 ? statement.Length : from;
                 List<string> items = Split(statement.Substring(head.Length, end - head.Length), ',', true);
                 var spelt = new string[items.Count];
@@ -137,25 +137,16 @@ namespace Microsoft.Practices.EnterpriseLibrary.Data
             return result.ToString();
         }
 
-        /// <summary>Splits outside quotes and parentheses; a kept separator stays with the part
-        /// before it when keepSeparator is false, and is dropped when it is true.</summary>
+        /// <summary>Splits text at each separator that stands outside quotes and parentheses; the
+        /// separator ends the part before it, or is dropped with dropSeparator.</summary>
         private static List<string> Split(string text, char separator, bool dropSeparator)
         {
             var parts = new List<string>();
-            int depth = 0, start = 0;
-            char quote = '\0';
+            bool[] top = TopLevel(text);
+            int start = 0;
             for (int i = 0; i < text.Length; i++)
             {
-                char c = text[i];
-                if (quote != '\0')
-                {
-                    if (c == quote) quote = '\0';
-                }
-                else if (c == '\'' || c == '"') quote = c;
-                else if (c == '[') quote = ']';
-                else if (c == '(') depth++;
-                else if (c == ')') depth--;
-                else if (c == separator && depth == 0)
+                if (top[i] && text[i] == separator)
                 {
                     parts.Add(text.Substring(start, i - start + (dropSeparator ? 0 : 1)));
                     start = i + 1;
@@ -168,9 +159,27 @@ namespace Microsoft.Practices.EnterpriseLibrary.Data
         /// <summary>The index of a keyword outside quotes and parentheses, or -1.</summary>
         private static int FindWord(string text, string word, int startAt)
         {
+            bool[] top = TopLevel(text);
+            for (int i = startAt; i + word.Length <= text.Length; i++)
+                if (top[i] && string.Compare(text, i, word, 0, word.Length, StringComparison.OrdinalIgnoreCase) == 0
+                    && (i == 0 || !IsWordChar(text[i - 1]))
+                    && (i + word.Length == text.Length || !IsWordChar(text[i + word.Length])))
+                    return i;
+            return -1;
+        }
+
+        private static bool IsWordChar(char c)
+        {
+            return char.IsLetterOrDigit(c) || c == '_';
+        }
+
+        /// <summary>Marks each position of text that stands outside quotes and parentheses.</summary>
+        private static bool[] TopLevel(string text)
+        {
+            var top = new bool[text.Length];
             int depth = 0;
             char quote = '\0';
-            for (int i = startAt; i < text.Length; i++)
+            for (int i = 0; i < text.Length; i++)
             {
                 char c = text[i];
                 if (quote != '\0')
@@ -181,12 +190,9 @@ namespace Microsoft.Practices.EnterpriseLibrary.Data
                 else if (c == '[') quote = ']';
                 else if (c == '(') depth++;
                 else if (c == ')') depth--;
-                else if (depth == 0 && string.Compare(text, i, word, 0, word.Length, StringComparison.OrdinalIgnoreCase) == 0
-                         && (i == 0 || !char.IsLetterOrDigit(text[i - 1]) && text[i - 1] != '_')
-                         && (i + word.Length == text.Length || !char.IsLetterOrDigit(text[i + word.Length]) && text[i + word.Length] != '_'))
-                    return i;
+                else top[i] = depth == 0;
             }
-            return -1;
+            return top;
         }
     }
 }
