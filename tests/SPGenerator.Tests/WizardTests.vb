@@ -15,6 +15,8 @@ Public Class WizardTests
         Ui.Run(Sub()
                    Dim wizard As frmSPGenerator = Ui.ShowWizard()
                    Dim insertColumn As UltraGridColumn = wizard.ScriptTables1.grdTables.DisplayLayout.Bands(0).Columns("CREATE_INSERT")
+                   ' Behind the licence the wizard runs as a demo, which locks the Delete ticks.
+                   Assert.Equal(Activation.NoEdit, wizard.ScriptTables1.grdTables.DisplayLayout.Bands(0).Columns("CREATE_DELETE").CellActivation)
                    Assert.Equal("WelcomeControl1", Page(wizard))
                    wizard.btnNext.PerformClick()
                    Assert.Equal("StoredProcedureProperties1", Page(wizard))
