@@ -24,7 +24,7 @@ namespace Microsoft.Practices.EnterpriseLibrary.Data
 
         public DbCommand GetSqlStringCommand(string query)
         {
-            return new NpgsqlCommand(TSql.Rewrite(query, null));
+            return new NpgsqlCommand(query);
         }
 
         public void AddInParameter(DbCommand command, string name, DbType dbType, object value)
@@ -131,7 +131,7 @@ namespace Microsoft.Practices.EnterpriseLibrary.Data
                             spelt[i] = name.Groups[1].Value;
                     }
                 }
-                names?.Add(spelt);
+                names.Add(spelt);
                 result.Append(head.Value).Append(string.Join(",", items)).Append(statement.Substring(end));
             }
             return result.ToString();
