@@ -132,11 +132,15 @@ Namespace Infragistics.Win.UltraWinGrid
             viewColumn.Name = column.Key
             viewColumn.DataPropertyName = column.Key
             viewColumn.ValueType = Table.Columns(column.Key).DataType
+            ShowSettings(column, viewColumn)
+            Return viewColumn
+        End Function
+
+        Private Shared Sub ShowSettings(ByVal column As UltraGridColumn, ByVal viewColumn As DataGridViewColumn)
             viewColumn.HeaderText = column.Header.Caption
             viewColumn.Visible = Not column.Hidden
             viewColumn.ReadOnly = column.CellActivation = Activation.NoEdit
-            Return viewColumn
-        End Function
+        End Sub
 
         Private Function IsCheckBox(ByVal column As UltraGridColumn) As Boolean
             Return column.Style = ColumnStyle.CheckBox OrElse Table.Columns(column.Key).DataType Is GetType(Boolean)
@@ -150,9 +154,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 View.Columns.RemoveAt(position)
                 View.Columns.Insert(position, NewViewColumn(column))
             Else
-                viewColumn.HeaderText = column.Header.Caption
-                viewColumn.Visible = Not column.Hidden
-                viewColumn.ReadOnly = column.CellActivation = Activation.NoEdit
+                ShowSettings(column, viewColumn)
             End If
         End Sub
     End Class
