@@ -211,8 +211,8 @@ namespace braneRia.DBStructure
             foreach (DataRow row in dataSet.Tables[1].Rows)
             {
                 // populate table key
-                DataView dvTableCount = dataSet.Tables[0].DefaultView;
-                dvTableCount.RowFilter = "TABLE_NAME = '" + row["TABLE_NAME"] + "'";
+                DataView dvTableCount = new DataView(dataSet.Tables[0]);
+                dvTableCount.RowFilter = "TABLE_NAME = '" + row["TABLE_NAME"].ToString().Replace("'", "''") + "'";
 
                 row["TableID"] = dvTableCount[0]["TableID"];
                 row["ColumnID"] = intTableID;
@@ -237,9 +237,9 @@ namespace braneRia.DBStructure
             // constraint name and column name, and stays null otherwise.
             foreach (DataRow row in dataSet.Tables[2].Rows)
             {
-                DataView dvColumnCount = dataSet.Tables[1].DefaultView;
+                DataView dvColumnCount = new DataView(dataSet.Tables[1]);
                 // get foreign column id
-                dvColumnCount.RowFilter = "CONSTRAINT_NAME = '" + row["CONSTRAINT_NAME"] + "' AND COLUMN_NAME = '" + row["FOREIGNCOLUMN"] + "'";
+                dvColumnCount.RowFilter = "CONSTRAINT_NAME = '" + row["CONSTRAINT_NAME"].ToString().Replace("'", "''") + "' AND COLUMN_NAME = '" + row["FOREIGNCOLUMN"].ToString().Replace("'", "''") + "'";
 
                 if (dvColumnCount.Count > 0)
                 {
@@ -262,8 +262,8 @@ namespace braneRia.DBStructure
             // the same constraint and foreign column. Where no row matches, the value stays null.
             foreach (DataRow row in dataSet.Tables[3].Rows)
             {
-                DataView dvColumnCount = dataSet.Tables[2].DefaultView;
-                dvColumnCount.RowFilter = "CONSTRAINT_NAME = '" + row["CONSTRAINT_NAME"] + "' AND FOREIGNCOLUMN = '" + row["FOREIGNCOLUMN"] + "'";
+                DataView dvColumnCount = new DataView(dataSet.Tables[2]);
+                dvColumnCount.RowFilter = "CONSTRAINT_NAME = '" + row["CONSTRAINT_NAME"].ToString().Replace("'", "''") + "' AND FOREIGNCOLUMN = '" + row["FOREIGNCOLUMN"].ToString().Replace("'", "''") + "'";
                 if (dvColumnCount.Count > 0)
                 {
                     // poulate parent table id

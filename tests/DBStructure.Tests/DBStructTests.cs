@@ -43,6 +43,8 @@ namespace braneRia.DBStructure.Tests
             Assert.Equal("decimal", Column("customers", "credit")["DATA_TYPE"]);
             Assert.Equal("datetime", Column("orders", "order_date")["DATA_TYPE"]);
             Assert.Equal(13, ds.Tables["COLUMNS"].Rows.Count);
+            // The tables' own views are left unfiltered for the callers that bind to them.
+            Assert.All(ds.Tables.Cast<DataTable>(), t => Assert.Equal(t.Rows.Count, t.DefaultView.Count));
 
             DataRow parent = ds.Tables["PRIMARYTABLES"].Select("CONSTRAINT_NAME = 'fk_orders_customers'").Single();
             Assert.Equal("customers", parent["PRIMARYTABLE"]);
