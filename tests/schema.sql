@@ -1,4 +1,5 @@
--- Test schema: identity keys, a one-column and a two-column foreign key, and a role.
+-- Test schema: identity keys, a one-column and a two-column foreign key, an unlimited varchar,
+-- and a role.
 DO $$BEGIN
     IF NOT EXISTS (SELECT FROM pg_roles WHERE rolname = 'report_reader') THEN CREATE ROLE report_reader; END IF;
 END$$;
@@ -20,4 +21,5 @@ CREATE TABLE shipments (
     order_id int NOT NULL,
     line_no int NOT NULL,
     shipped_on date,
+    note varchar,
     CONSTRAINT fk_shipments_order_lines FOREIGN KEY (order_id, line_no) REFERENCES order_lines);

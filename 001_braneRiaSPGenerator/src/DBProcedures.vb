@@ -111,8 +111,8 @@ Public Class DBProcedures
         Dim colCount As Integer
         For colCount = 0 To topCount
             ' The parameter rules are: non-key columns go into insert and update, key columns go
-            ' into update only (the loop at Skiploop adds them for delete and getsingle), and
-            ' getall gets no parameters.
+            ' into update, and into insert unless they are identity columns (the loop at Skiploop
+            ' adds them for delete and getsingle), and getall gets no parameters.
             If dview(colCount)("ISPRIMARY") = 0 Then
                 If strParametersFor = "insert" Then
                     GoTo AddParameters
@@ -121,13 +121,15 @@ Public Class DBProcedures
                 End If
 
             ElseIf dview(colCount)("ISPRIMARY") = 1 Then
-                If strParametersFor = "update" Then
+                If strParametersFor = "update" OrElse (strParametersFor = "insert" AndAlso dview(colCount)("IDENTITYCOLUMN") = 0) Then
                     GoTo AddParameters
                 End If
             End If
             GoTo Skiploop
 
-AddParameters:  strBuilder.Append("@")
+            ' The comma that separates a parameter from the one before it ends that one's line.
+AddParameters:  If strBuilder.Length > 0 Then strBuilder.Insert(strBuilder.Length - Environment.NewLine.Length, ",")
+            strBuilder.Append("@")
             strBuilder.Append(dview(colCount)("COLUMN_NAME"))
             If DisplayParmDataType Then
                 strBuilder.Append(" ")
@@ -140,7 +142,8 @@ AddParameters:  strBuilder.Append("@")
                         strBuilder.Append("(")
                         Select Case dview(colCount)("DATA_TYPE").ToString.ToUpper
                             Case "VARCHAR", "CHAR", "NVARCHAR", "NCHAR"
-                                strBuilder.Append(dview(colCount)("CHARACTER_MAXIMUM_LENGTH"))
+                                ' A length of -1 stands for an unlimited (max) column.
+                                strBuilder.Append(IIf(dview(colCount)("CHARACTER_MAXIMUM_LENGTH") = -1, "max", dview(colCount)("CHARACTER_MAXIMUM_LENGTH")))
                             Case "DECIMAL", "NUMERIC"
                                 strBuilder.Append(dview(colCount)("NUMERIC_PRECISION"))
                                 strBuilder.Append(", ")
@@ -157,9 +160,6 @@ AddParameters:  strBuilder.Append("@")
                     strBuilder.Append(dview(colCount)("Default_Value"))
                 End If
             End If
-            If colCount < topCount Then
-                strBuilder.Append(",")
-            End If
             strBuilder.AppendLine()
             Continue For
 
@@ -167,6 +167,7 @@ AddParameters:  strBuilder.Append("@")
 ' getsingle produce a parameter on this path, with its type but never a default. For getall,
 ' nothing is written at all.
 Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "delete" Or strParametersFor = "getsingle") Then
+                If strBuilder.Length > 0 Then strBuilder.Insert(strBuilder.Length - Environment.NewLine.Length, ",")
                 strBuilder.Append("@")
                 strBuilder.Append(dview(colCount)("COLUMN_NAME"))
                 strBuilder.Append(" ")
@@ -340,9 +341,9 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
             Dim strTable As String
             Dim strProcname As String
             strTable = GetTableNameForProcedure(strTableName)
-            ' The parts are joined in the same order as GetProcedureName, so the drop targets the
-            ' name that the CREATE statement uses.
-            strProcname = _ProcedurePrefix & Prefix & strTable & Suffix & _ProcedureSuffix
+            ' The parts are joined in the same order as GetProcedureName, and trimmed as there, so
+            ' the drop targets the name that the CREATE statement uses.
+            strProcname = _ProcedurePrefix.Trim & Prefix.Trim & strTable.Trim & Suffix.Trim & _ProcedureSuffix.Trim
             ' Types P and PC in sys.objects cover both T-SQL and CLR stored procedures.
             strDropscript = "If Exists(SELECT * FROM sys.objects Where object_id = OBJECT_ID(N'dbo.[" & strProcname & "]') AND type in (N'P', N'PC'))" & vbCrLf & _
                             "DROP PROCEDURE [dbo].[" & strProcname & "]" & vbCrLf & _
@@ -425,7 +426,9 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
         'In case of Get Single stored procedure, get parent table columns flags should be on
         strProcSyntax.AppendLine(GetColumnNames("getsingle", dview, "", dviewParentTables, dviewParentColumns, strTableAlias))
         strProcSyntax.Append(Me.GetFromClauseForGet(dview, dviewParentTables, dviewParentColumns, "getsingle", strTableAlias))
-        strProcSyntax.AppendLine(GetWhereClause(dview))
+        ' The key columns are qualified as in the FROM clause, since a joined parent table may
+        ' have columns of the same names.
+        strProcSyntax.AppendLine(GetWhereClause(dview, If(strTableAlias.Trim <> "", strTableAlias.Trim, CStr(dview(0)("TABLE_NAME"))) & "."))
         strProcSyntax.AppendLine("GO")
         Return strProcSyntax.ToString
     End Function
@@ -518,15 +521,15 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                 ' A parent table is joined only through a column whose constraint has at least one
                 ' parent column flagged for this procedure type. dviewParentColumns and
                 ' dviewParentTables must not be Nothing for getall or getsingle.
-                dviewParentColumns.RowFilter = "CONSTRAINT_NAME = '" & dview(i)("CONSTRAINT_NAME") & "'" & " AND INCLUDEINGETALL = 1"
+                dviewParentColumns.RowFilter = "CONSTRAINT_NAME = '" & dview(i)("CONSTRAINT_NAME").ToString.Replace("'", "''") & "'" & " AND INCLUDEINGETALL = 1"
             Else
-                dviewParentColumns.RowFilter = "CONSTRAINT_NAME = '" & dview(i)("CONSTRAINT_NAME") & "'" & " AND INCLUDEINGETSINGLE = 1"
+                dviewParentColumns.RowFilter = "CONSTRAINT_NAME = '" & dview(i)("CONSTRAINT_NAME").ToString.Replace("'", "''") & "'" & " AND INCLUDEINGETSINGLE = 1"
             End If
             If dviewParentColumns.Count > 0 Then
                 filterData = False
                 ' Only parent table rows with a non-empty TableAlias match. When none match, the
                 ' join falls back to the parent table name.
-                dviewParentTables.RowFilter = "PRIMARYTABLE = '" & dviewParentColumns(0)("PRIMARYTABLE").ToString & "' And TableAlias <> ''"
+                dviewParentTables.RowFilter = "PRIMARYTABLE = '" & dviewParentColumns(0)("PRIMARYTABLE").ToString.Replace("'", "''") & "' And TableAlias <> ''"
                 ' With more than one parent column, the join conditions come from
                 ' GetParentKeyInformation rather than from the view.
                 If dviewParentColumns.Count > 1 Then
@@ -643,10 +646,10 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                 ' VALUES list below uses the same filter, which keeps the two lists aligned by
                 ' position.
                 If dview(colCount)("IDENTITYCOLUMN") = 0 Then
-                    strBuilder.Append(Chr(9) & Chr(9) & strColumnPrefix & "" & dview(colCount)("COLUMN_NAME"))
-                    If colCount < topCount Then
-                        strBuilder.Append(",") 'Insert column comma separator (,) except for the last parameter. 
+                    If strBuilder.ToString.Trim <> "" Then
+                        strBuilder.Insert(strBuilder.Length - Environment.NewLine.Length, ",") 'Insert column comma separator (,) after the column written before. 
                     End If
+                    strBuilder.Append(Chr(9) & Chr(9) & strColumnPrefix & "" & dview(colCount)("COLUMN_NAME"))
                     strBuilder.AppendLine()
                 End If
             Else
@@ -712,10 +715,10 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
         Dim parentTableAlias As String
         ' This replaces whatever filter GetFromClauseForGet or an earlier call left on the shared
         ' view, so call order does not affect the result.
-        dviewParentColumns.RowFilter = "CONSTRAINT_NAME = '" & strConstraintName & "'"
+        dviewParentColumns.RowFilter = "CONSTRAINT_NAME = '" & strConstraintName.Replace("'", "''") & "'"
         topCount = dviewParentColumns.Count - 1
         For colCount = 0 To topCount
-            dviewParentTables.RowFilter = "PRIMARYTABLE = '" & dviewParentColumns(colCount)("PRIMARYTABLE") & "' AND TableAlias <> ''"
+            dviewParentTables.RowFilter = "PRIMARYTABLE = '" & dviewParentColumns(colCount)("PRIMARYTABLE").ToString.Replace("'", "''") & "' AND TableAlias <> ''"
             If dviewParentTables.Count > 0 Then
                 parentTableAlias = dviewParentTables(0)("TableAlias")
             Else
@@ -766,9 +769,10 @@ Skipit:     'Column not included then skip it
     ''' Gets Where clause on primary key columns
     ''' </summary>
     ''' <param name="dview">Table column details</param>
+    ''' <param name="strColumnQualifier">Table name or alias with its dot, put before each key column</param>
     ''' <returns>Where clause as part of Get Single, Update and Delete</returns>
     ''' <remarks></remarks>
-    Private Function GetWhereClause(ByVal dview As DataView)
+    Private Function GetWhereClause(ByVal dview As DataView, Optional ByVal strColumnQualifier As String = "")
         Dim strBuilder As New StringBuilder
         Dim topCount As Integer = dview.Count - 1
         Dim colCount As Integer
@@ -785,6 +789,7 @@ Skipit:     'Column not included then skip it
                     strBuilder.Append(" AND ")
                 End If
                 strBuilder.Append(Chr(9) & Chr(9))
+                strBuilder.Append(strColumnQualifier)
                 strBuilder.Append(dview(colCount)("COLUMN_NAME"))
                 strBuilder.Append(" = ")
                 strBuilder.Append("@")
@@ -804,14 +809,14 @@ Skipit:     'Column not included then skip it
             ' Key columns are left out so the update never changes the row's identity, and
             ' identity columns are left out because they cannot be updated.
             If dview(colCount)("ISPRIMARY") = 0 AndAlso dview(colCount)("IDENTITYCOLUMN") = 0 Then
+                If strBuilder.ToString.Trim <> "SET" Then
+                    strBuilder.Insert(strBuilder.Length - Environment.NewLine.Length, ",") 'Insert column comma separator (,) after the column written before. 
+                End If
                 strBuilder.Append(Chr(9) & Chr(9))
                 strBuilder.Append(dview(colCount)("COLUMN_NAME"))
                 strBuilder.Append(" = ")
                 strBuilder.Append("@")
                 strBuilder.Append(dview(colCount)("COLUMN_NAME"))
-                If colCount < topCount Then
-                    strBuilder.Append(",") 'Insert column comma separator (,) except for the last parameter. 
-                End If
                 strBuilder.AppendLine()
             End If
         Next

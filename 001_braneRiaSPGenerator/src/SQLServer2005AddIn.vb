@@ -108,8 +108,9 @@ Friend NotInheritable Class ObjectNode
         If _isTable Then
             _name = node("Name").ToString()
             _schema = node("Schema").ToString()
-            ' For a table, the database name is taken from the parent node's Name.
-            _database = node.Parent.Name
+            ' A table's parent node is the Tables folder, so the database name is taken from the
+            ' Name of the folder's parent.
+            _database = node.Parent.Parent.Name
             ' The node's connection string is prefixed with the database. For example, database
             ' Sales and "Data Source=.;Integrated Security=True" give "Database=Sales;Data
             ' Source=.;Integrated Security=True".
@@ -203,6 +204,7 @@ Public Class SPGeneratorMenu
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             Finally
+                If frmMain IsNot Nothing Then frmMain.Dispose()
                 frmMain = Nothing
                 If Not sw Is Nothing Then
                     sw.Dispose()

@@ -74,7 +74,7 @@ Public Class ScriptSPAs
             If txtScriptToFileName.Text = "" Then
                 errSaveAs.SetError(txtScriptToFileName, "File Name should be provided.")
                 Return False
-            ElseIf Not txtScriptToFileName.Text.EndsWith(".sql") Then
+            ElseIf Not txtScriptToFileName.Text.EndsWith(".sql", StringComparison.OrdinalIgnoreCase) Then
                 errSaveAs.SetError(txtScriptToFileName, "File Name should be a valid SQL File.")
                 Return False
             Else
@@ -115,17 +115,18 @@ Public Class ScriptSPAs
 
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
 
-        Dim dlgSaveFile As New SaveFileDialog
-        dlgSaveFile.DefaultExt = "*.sql"
-        dlgSaveFile.Filter = "SQL Files (*.sql)|*.sql|All Files (*.*)|*.*"
-        dlgSaveFile.FilterIndex = 1
-        dlgSaveFile.RestoreDirectory = True
+        Using dlgSaveFile As New SaveFileDialog
+            dlgSaveFile.DefaultExt = "*.sql"
+            dlgSaveFile.Filter = "SQL Files (*.sql)|*.sql|All Files (*.*)|*.*"
+            dlgSaveFile.FilterIndex = 1
+            dlgSaveFile.RestoreDirectory = True
 
-        If dlgSaveFile.ShowDialog = DialogResult.OK Then
-            _FileName = dlgSaveFile.FileName
-            txtScriptToFileName.Text = _FileName
-            ' After a browse, the path can only change through Browse.
-            txtScriptToFileName.ReadOnly = True
-        End If
+            If dlgSaveFile.ShowDialog = DialogResult.OK Then
+                _FileName = dlgSaveFile.FileName
+                txtScriptToFileName.Text = _FileName
+                ' After a browse, the path can only change through Browse.
+                txtScriptToFileName.ReadOnly = True
+            End If
+        End Using
     End Sub
 End Class

@@ -323,22 +323,23 @@ Public Class ScriptTables
             Case "CREATE_SELECT"
                 grdTables.DisplayLayout.Bands(3).Columns("INCLUDEINGETALL").Hidden = Not Display
                 grdTables.DisplayLayout.Bands(1).Columns("INCLUDEINGETALL").Hidden = Not Display
-                grdTables.DisplayLayout.Bands(1).Columns("COLUMN_ALIAS").Hidden = Not Display
-                grdTables.DisplayLayout.Bands(3).Columns("COLUMN_ALIAS").Hidden = Not Display
-                ' Hiding a select option hides the whole parameter bands 2 and 3.
-                grdTables.DisplayLayout.Bands(2).Hidden = Not Display
-                grdTables.DisplayLayout.Bands(3).Hidden = Not Display
+                grdTables.DisplayLayout.Bands(1).Columns("COLUMN_ALIAS").Hidden = Not (_AllowGetAll OrElse _AllowGetSingle)
+                grdTables.DisplayLayout.Bands(3).Columns("COLUMN_ALIAS").Hidden = Not (_AllowGetAll OrElse _AllowGetSingle)
+                ' The aliases and the parameter bands 2 and 3 are hidden only when neither select
+                ' option is allowed, as in InitializeLayout.
+                grdTables.DisplayLayout.Bands(2).Hidden = Not (_AllowGetAll OrElse _AllowGetSingle)
+                grdTables.DisplayLayout.Bands(3).Hidden = Not (_AllowGetAll OrElse _AllowGetSingle)
             Case "CREATE_SELECT_SINGLE"
                 grdTables.DisplayLayout.Bands(1).Columns("INCLUDEINGETSINGLE").Hidden = Not Display
                 grdTables.DisplayLayout.Bands(3).Columns("INCLUDEINGETSINGLE").Hidden = Not Display
-                grdTables.DisplayLayout.Bands(1).Columns("COLUMN_ALIAS").Hidden = Not Display
-                grdTables.DisplayLayout.Bands(3).Columns("COLUMN_ALIAS").Hidden = Not Display
-                grdTables.DisplayLayout.Bands(2).Hidden = Not Display
-                grdTables.DisplayLayout.Bands(3).Hidden = Not Display
+                grdTables.DisplayLayout.Bands(1).Columns("COLUMN_ALIAS").Hidden = Not (_AllowGetAll OrElse _AllowGetSingle)
+                grdTables.DisplayLayout.Bands(3).Columns("COLUMN_ALIAS").Hidden = Not (_AllowGetAll OrElse _AllowGetSingle)
+                grdTables.DisplayLayout.Bands(2).Hidden = Not (_AllowGetAll OrElse _AllowGetSingle)
+                grdTables.DisplayLayout.Bands(3).Hidden = Not (_AllowGetAll OrElse _AllowGetSingle)
 
             Case "CREATE_INSERT", "CREATE_UPDATE"
-                ' Insert and update share this one column.
-                grdTables.DisplayLayout.Bands(1).Columns("DEFAULT_VALUE").Hidden = Not Display
+                ' Insert and update share this one column, hidden only when neither is allowed.
+                grdTables.DisplayLayout.Bands(1).Columns("DEFAULT_VALUE").Hidden = Not (_AllowInsert OrElse _AllowUpdate)
         End Select
     End Sub
    

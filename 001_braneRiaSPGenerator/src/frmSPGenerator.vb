@@ -153,8 +153,8 @@ Public Class frmSPGenerator
         ' the save-as options.
         If ValidateOptions() Then
             Try
-                ' GenerateScripts shows its own errors and swallows them, so this path usually
-                ' still ends with DialogResult OK.
+                ' GenerateScripts shows its own error and passes it on, so a failed run ends in
+                ' the Catch below with DialogResult Cancel.
                 StartGeneration()
                 Me.DialogResult = DialogResult.OK
                 Me.Close()
@@ -486,7 +486,7 @@ Public Class frmSPGenerator
                 objForeignKeyDataview = objds.Tables(3).DefaultView
 
                 'Set the filter on the table name for columns
-                objFldsDataview.RowFilter = "TABLE_NAME = '" & objTablesRow("TABLE_NAME") & "'"
+                objFldsDataview.RowFilter = "TABLE_NAME = '" & objTablesRow("TABLE_NAME").ToString.Replace("'", "''") & "'"
 
                 'Process Insert.
                 If CType(objTablesRow("CREATE_INSERT"), Boolean) Then
@@ -563,9 +563,10 @@ Public Class frmSPGenerator
 
         Catch ex As Exception
 
-            ' Errors are reported here and not rethrown, so the caller cannot tell that generation
+            ' Errors are reported here and passed on, so the caller can tell that generation
             ' failed.
             MessageBox.Show(ex.Message)
+            Throw
 
         End Try
 
@@ -599,13 +600,16 @@ Public Class frmSPGenerator
             Else
                 objStreamWriter = New StreamWriter(strFileName, True, Encoding.Default)
             End If
-            objStreamWriter.Write(objDBProcs.GetCopyrightComments)
-            objStreamWriter.WriteLine()
-            objStreamWriter.Write(objDBProcs.GetDisclaimer)
-            objStreamWriter.WriteLine()
-            objStreamWriter.Write(strProcedure.ToString)
-            objStreamWriter.Flush()
-            objStreamWriter.Dispose()
+            Try
+                objStreamWriter.Write(objDBProcs.GetCopyrightComments)
+                objStreamWriter.WriteLine()
+                objStreamWriter.Write(objDBProcs.GetDisclaimer)
+                objStreamWriter.WriteLine()
+                objStreamWriter.Write(strProcedure.ToString)
+                objStreamWriter.Flush()
+            Finally
+                objStreamWriter.Dispose()
+            End Try
 
         ElseIf ScriptSPAs1.ScriptTo.ToLower() = "script to new query window" Then
             Dim objDBProcs As DBProcedures

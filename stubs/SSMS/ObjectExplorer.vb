@@ -107,8 +107,10 @@ Namespace Microsoft.SqlServer.Management.UI.VSIntegration.ObjectExplorer
             Return New ObjectExplorerNode("Server[@Name='" & server & "']/Database[@Name='" & database & "']", database, Nothing, Nothing, connectionString, DatabaseMenu)
         End Function
 
+        ''' <summary>A table node, under the database's Tables folder as in Object Explorer.</summary>
         Public Function TableNode(ByVal database As ObjectExplorerNode, ByVal schema As String, ByVal table As String) As ObjectExplorerNode
-            Return New ObjectExplorerNode(database.Context & "/Table[@Name='" & table & "' and @Schema='" & schema & "']", table, schema, database, database.Connection.ConnectionString, TableMenu)
+            Dim folder As New ObjectExplorerNode(database.Context & "/Folder[@Name='Tables']", "Tables", Nothing, database, database.Connection.ConnectionString, Nothing)
+            Return New ObjectExplorerNode(database.Context & "/Table[@Name='" & table & "' and @Schema='" & schema & "']", table, schema, folder, database.Connection.ConnectionString, TableMenu)
         End Function
 
         Public Sub SelectNode(ByVal node As INodeInformation)

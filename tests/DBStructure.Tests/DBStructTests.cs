@@ -42,7 +42,7 @@ namespace braneRia.DBStructure.Tests
             Assert.Equal(50, name["CHARACTER_MAXIMUM_LENGTH"]);
             Assert.Equal("decimal", Column("customers", "credit")["DATA_TYPE"]);
             Assert.Equal("datetime", Column("orders", "order_date")["DATA_TYPE"]);
-            Assert.Equal(13, ds.Tables["COLUMNS"].Rows.Count);
+            Assert.Equal(14, ds.Tables["COLUMNS"].Rows.Count);
             // The tables' own views are left unfiltered for the callers that bind to them.
             Assert.All(ds.Tables.Cast<DataTable>(), t => Assert.Equal(t.Rows.Count, t.DefaultView.Count));
 

@@ -80,6 +80,17 @@ Public Class PagesTests
                    Assert.False(bands(0).Columns("CREATE_INSERT").Hidden OrElse bands(1).Columns("DEFAULT_VALUE").Hidden OrElse bands(1).Columns("INCLUDEINGETALL").Hidden)
                    Assert.False(bands(2).Hidden OrElse bands(3).Hidden)
                    Assert.True(bands(0).Columns("CREATE_DELETE").Hidden)
+                   ' A shared column or band stays while another procedure type still needs it.
+                   page.AllowUpdate = True
+                   page.AllowUpdate = False
+                   page.AllowGetSingle = True
+                   page.AllowGetSingle = False
+                   Assert.False(bands(1).Columns("DEFAULT_VALUE").Hidden OrElse bands(1).Columns("COLUMN_ALIAS").Hidden OrElse bands(2).Hidden OrElse bands(3).Hidden)
+                   page.AllowGetSingle = True
+                   page.AllowGetAll = False
+                   Assert.False(bands(3).Columns("COLUMN_ALIAS").Hidden OrElse bands(2).Hidden OrElse bands(3).Hidden)
+                   page.AllowGetSingle = False
+                   page.AllowGetAll = True
 
                    ' Select All ticks the shown procedure columns only; De-Select All clears them.
                    page.btnSelectAll.PerformClick()

@@ -24,18 +24,30 @@ Public Class ScriptTests
         Assert.Contains("CREATE PROCEDURE orders" & NL & "@customer_id int," & NL & "@order_date datetime" & NL & "AS", insert)
         Assert.Contains(vbTab & "INSERT INTO orders" & NL & vbTab & "(" & NL & vbTab & vbTab & "customer_id," & NL & vbTab & vbTab & "order_date" & NL, insert)
         Assert.Contains(vbTab & vbTab & "@customer_id," & NL & vbTab & vbTab & "@order_date" & NL, insert)
+        ' Key columns that are not identities are declared too; an unlimited varchar is max.
+        Assert.Contains("CREATE PROCEDURE order_lines" & NL & "@order_id int," & NL & "@line_no int," & NL & "@product varchar(40)" & NL & "AS", Script(procedures, "order_lines", "insert"))
+        Assert.Contains("@note varchar(max)" & NL, Script(procedures, "shipments", "insert"))
 
         Dim update As String = Script(procedures, "customers", "update")
         Assert.Contains("@customer_id int," & NL & "@name varchar(50)," & NL & "@credit decimal(10, 2)" & NL, update)
         Assert.Contains(vbTab & "SET" & NL & vbTab & vbTab & "name = @name," & NL & vbTab & vbTab & "credit = @credit" & NL & vbTab & "WHERE" & NL & vbTab & vbTab & "customer_id = @customer_id", update)
 
         Dim delete As String = Script(procedures, "order_lines", "delete")
-        Assert.Contains("CREATE PROCEDURE order_lines" & NL & "@order_id int" & NL & "@line_no int" & NL & "AS", delete)
+        Assert.Contains("CREATE PROCEDURE order_lines" & NL & "@order_id int," & NL & "@line_no int" & NL & "AS", delete)
         Assert.Contains("DELETE FROM order_lines" & vbTab & "WHERE" & NL & vbTab & vbTab & "order_id = @order_id" & NL & " AND " & vbTab & vbTab & "line_no = @line_no", delete)
 
         Dim getSingle As String = Script(procedures, "customers", "getsingle")
         Assert.Contains("SELECT " & NL & vbTab & "customers.customer_id" & NL & vbTab & ",customers.name" & NL & vbTab & ",customers.credit" & NL, getSingle)
-        Assert.Contains("FROM " & NL & vbTab & "customers" & NL & vbTab & "WHERE" & NL & vbTab & vbTab & "customer_id = @customer_id", getSingle)
+        ' The key columns are qualified, as the joined parent table has columns of those names.
+        Assert.Contains("order_lines JOIN orders ON order_lines.order_id = orders.order_id" & vbTab & NL & vbTab & "WHERE" & NL & vbTab & vbTab & "order_lines.order_id = @order_id" & NL & " AND " & vbTab & vbTab & "order_lines.line_no = @line_no", Script(procedures, "order_lines", "getsingle"))
+
+        ' With the key or identity column last, no list ends in a comma.
+        Columns("orders").Sort = "ORDINAL_POSITION DESC"
+        insert = Script(procedures, "orders", "insert")
+        Assert.Contains("@order_date datetime," & NL & "@customer_id int" & NL & "AS", insert)
+        Assert.Contains(vbTab & vbTab & "order_date," & NL & vbTab & vbTab & "customer_id" & NL & vbTab & ")", insert)
+        Columns("customers").Sort = "ORDINAL_POSITION DESC"
+        Assert.Contains(vbTab & vbTab & "credit = @credit," & NL & vbTab & vbTab & "name = @name" & NL & vbTab & "WHERE", Script(procedures, "customers", "update"))
     End Sub
 
     <Fact>
