@@ -647,7 +647,7 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                 ' position.
                 If dview(colCount)("IDENTITYCOLUMN") = 0 Then
                     If strBuilder.ToString.Trim <> "" Then
-                        strBuilder.Insert(strBuilder.Length - Environment.NewLine.Length, ",") 'Insert column comma separator (,) after the column written before. 
+                        strBuilder.Insert(strBuilder.Length - Environment.NewLine.Length, ",") 'Insert column comma separator (,) after the column written before.
                     End If
                     strBuilder.Append(Chr(9) & Chr(9) & strColumnPrefix & "" & dview(colCount)("COLUMN_NAME"))
                     strBuilder.AppendLine()
@@ -810,7 +810,7 @@ Skipit:     'Column not included then skip it
             ' identity columns are left out because they cannot be updated.
             If dview(colCount)("ISPRIMARY") = 0 AndAlso dview(colCount)("IDENTITYCOLUMN") = 0 Then
                 If strBuilder.ToString.Trim <> "SET" Then
-                    strBuilder.Insert(strBuilder.Length - Environment.NewLine.Length, ",") 'Insert column comma separator (,) after the column written before. 
+                    strBuilder.Insert(strBuilder.Length - Environment.NewLine.Length, ",") 'Insert column comma separator (,) after the column written before.
                 End If
                 strBuilder.Append(Chr(9) & Chr(9))
                 strBuilder.Append(dview(colCount)("COLUMN_NAME"))
