@@ -189,7 +189,7 @@ Public Class SPGeneratorMenu
     Protected Overrides Sub Invoke()
         Dim objectNode As ObjectNode = ObjectNode.GetInstanceOnSelectedNode(_objSQLServer2005AddIn)
         If Not objectNode Is Nothing Then
-            Dim frmMain As frmSPGenerator
+            Dim frmMain As frmSPGenerator = Nothing
             Try
                 ' A database node opens the dialog with the database name and False. Any other
                 ' node opens it with the table name and True.
