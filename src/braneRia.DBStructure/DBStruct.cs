@@ -185,12 +185,12 @@ namespace braneRia.DBStructure
             column.DataType = Type.GetType("System.Int32");
             dataSet.Tables[0].Columns.Add(column);
 
-            int intTableID = 1;
+            int intNextID = 1;
             foreach (DataRow row in dataSet.Tables[0].Rows)
             {
                 // populate table key
-                row["TableId"] = intTableID;
-                intTableID = intTableID + 1;
+                row["TableID"] = intNextID;
+                intNextID = intNextID + 1;
             }
 
             // populate column key
@@ -204,19 +204,19 @@ namespace braneRia.DBStructure
             column.DataType = Type.GetType("System.Int32");
             dataSet.Tables[1].Columns.Add(column);
 
-            intTableID = 1;
+            intNextID = 1;
             // ColumnID is a 1-based counter across all columns of all tables, not per table. Each
             // column's TableID is looked up by table name, and the first matching row of TABLES is
             // used.
             foreach (DataRow row in dataSet.Tables[1].Rows)
             {
                 // populate table key
-                DataView dvTableCount = new DataView(dataSet.Tables[0]);
-                dvTableCount.RowFilter = "TABLE_NAME = '" + row["TABLE_NAME"].ToString().Replace("'", "''") + "'";
+                DataView dvTables = new DataView(dataSet.Tables[0]);
+                dvTables.RowFilter = "TABLE_NAME = '" + row["TABLE_NAME"].ToString().Replace("'", "''") + "'";
 
-                row["TableID"] = dvTableCount[0]["TableID"];
-                row["ColumnID"] = intTableID;
-                intTableID = intTableID + 1;
+                row["TableID"] = dvTables[0]["TableID"];
+                row["ColumnID"] = intNextID;
+                intNextID = intNextID + 1;
             }
 
             // foreign primary table
@@ -231,25 +231,25 @@ namespace braneRia.DBStructure
             column.DataType = Type.GetType("System.Int32");
             dataSet.Tables[2].Columns.Add(column);
 
-            intTableID = 1;
+            intNextID = 1;
             // ParentTableID is a new 1-based counter over the PRIMARYTABLES rows, so it is unique
             // within that table. ColumnID is copied only when a COLUMNS row has the same
             // constraint name and column name, and stays null otherwise.
             foreach (DataRow row in dataSet.Tables[2].Rows)
             {
-                DataView dvColumnCount = new DataView(dataSet.Tables[1]);
+                DataView dvColumns = new DataView(dataSet.Tables[1]);
                 // get foreign column id
-                dvColumnCount.RowFilter = "CONSTRAINT_NAME = '" + row["CONSTRAINT_NAME"].ToString().Replace("'", "''") + "' AND COLUMN_NAME = '" + row["FOREIGNCOLUMN"].ToString().Replace("'", "''") + "'";
+                dvColumns.RowFilter = "CONSTRAINT_NAME = '" + row["CONSTRAINT_NAME"].ToString().Replace("'", "''") + "' AND COLUMN_NAME = '" + row["FOREIGNCOLUMN"].ToString().Replace("'", "''") + "'";
 
-                if (dvColumnCount.Count > 0)
+                if (dvColumns.Count > 0)
                 {
-                    row["ColumnID"] = dvColumnCount[0]["ColumnID"];
+                    row["ColumnID"] = dvColumns[0]["ColumnID"];
                 }
 
                 // generate parent table id
-                row["ParentTableID"] = intTableID;
+                row["ParentTableID"] = intNextID;
                 
-                intTableID = intTableID + 1;
+                intNextID = intNextID + 1;
             }
 
             // add parent tableid to foreign keys table
@@ -262,18 +262,18 @@ namespace braneRia.DBStructure
             // the same constraint and foreign column. Where no row matches, the value stays null.
             foreach (DataRow row in dataSet.Tables[3].Rows)
             {
-                DataView dvColumnCount = new DataView(dataSet.Tables[2]);
-                dvColumnCount.RowFilter = "CONSTRAINT_NAME = '" + row["CONSTRAINT_NAME"].ToString().Replace("'", "''") + "' AND FOREIGNCOLUMN = '" + row["FOREIGNCOLUMN"].ToString().Replace("'", "''") + "'";
-                if (dvColumnCount.Count > 0)
+                DataView dvPrimaryTables = new DataView(dataSet.Tables[2]);
+                dvPrimaryTables.RowFilter = "CONSTRAINT_NAME = '" + row["CONSTRAINT_NAME"].ToString().Replace("'", "''") + "' AND FOREIGNCOLUMN = '" + row["FOREIGNCOLUMN"].ToString().Replace("'", "''") + "'";
+                if (dvPrimaryTables.Count > 0)
                 {
                     // poulate parent table id
-                    row["ParentTableID"] = dvColumnCount[0]["ParentTableID"];
+                    row["ParentTableID"] = dvPrimaryTables[0]["ParentTableID"];
                 }
             }
 
             // The keys are set only after the loops have filled the ids, because before that the
             // columns are still empty. FOREIGNKEYCOLUMNS gets no primary key.
-            dataSet.Tables[0].PrimaryKey = new DataColumn[] { dataSet.Tables[0].Columns["TableId"] };
+            dataSet.Tables[0].PrimaryKey = new DataColumn[] { dataSet.Tables[0].Columns["TableID"] };
             dataSet.Tables[1].PrimaryKey = new DataColumn[] { dataSet.Tables[1].Columns["ColumnID"] };
             dataSet.Tables[2].PrimaryKey = new DataColumn[] { dataSet.Tables[2].Columns["ParentTableID"] };
 
@@ -417,12 +417,12 @@ namespace braneRia.DBStructure
 
             // Five permission rows are added per user, always in the order Alter, Control,
             // Execute, Take Ownership, View Definition. With four users this gives 20 rows.
-            foreach(DataRow row1 in dataSet.Tables[0].Rows)
+            foreach(DataRow userRow in dataSet.Tables[0].Rows)
             {
                 // populate the permissions table
                 row = dataSet.Tables[1].NewRow();
 
-                row["principal_id"] = row1["principal_id"];
+                row["principal_id"] = userRow["principal_id"];
                 row["permission"] = "Alter";
                 row["grant"] = false;
                 row["withgrant"] = false;
@@ -430,7 +430,7 @@ namespace braneRia.DBStructure
                 dataSet.Tables[1].Rows.Add(row);
 
                 row = dataSet.Tables[1].NewRow();
-                row["principal_id"] = row1["principal_id"];
+                row["principal_id"] = userRow["principal_id"];
                 row["permission"] = "Control";
                 row["grant"] = false;
                 row["withgrant"] = false;
@@ -438,7 +438,7 @@ namespace braneRia.DBStructure
                 dataSet.Tables[1].Rows.Add(row);
 
                 row = dataSet.Tables[1].NewRow();
-                row["principal_id"] = row1["principal_id"];
+                row["principal_id"] = userRow["principal_id"];
                 row["permission"] = "Execute";
                 row["grant"] = false;
                 row["withgrant"] = false;
@@ -446,7 +446,7 @@ namespace braneRia.DBStructure
                 dataSet.Tables[1].Rows.Add(row);
 
                 row = dataSet.Tables[1].NewRow();
-                row["principal_id"] = row1["principal_id"];
+                row["principal_id"] = userRow["principal_id"];
                 row["permission"] = "Take Ownership";
                 row["grant"] = false;
                 row["withgrant"] = false;
@@ -454,7 +454,7 @@ namespace braneRia.DBStructure
                 dataSet.Tables[1].Rows.Add(row);
 
                 row = dataSet.Tables[1].NewRow();
-                row["principal_id"] = row1["principal_id"];
+                row["principal_id"] = userRow["principal_id"];
                 row["permission"] = "View Definition";
                 row["grant"] = false;
                 row["withgrant"] = false;
