@@ -357,15 +357,10 @@ namespace braneRia.DBStructure
         {
             Database dbSql = new SqlDatabase(this._ConnectionString);
 
-            string[] strArrayCommands = new string[1];
-
             // Principals whose principal_id is in this list are left out of the result.
-            strArrayCommands[0] = "SELECT name, principal_id " +
+            string strQuery = "SELECT name, principal_id " +
                                   "FROM sys.database_principals " +
                                   "Where principal_id not in (1, 3, 4, 16384, 16385, 16386, 16387, 16389, 16390, 16391, 16392, 16393)";
-
-            string strQuery = string.Join(" ", strArrayCommands);
-
 
             DataSet dataSet = dbSql.ExecuteDataSet(CommandType.Text, strQuery);
             dataSet.Tables[0].TableName = "users";
