@@ -114,7 +114,7 @@ Friend NotInheritable Class ObjectNode
             ' The node's connection string is prefixed with the database. For example, database
             ' Sales and "Data Source=.;Integrated Security=True" give "Database=Sales;Data
             ' Source=.;Integrated Security=True".
-            _cnnStr = "Database=" + database + ";" + CType(node.Connection.ConnectionString, String)
+            _cnnStr = "Database=" + database + ";" + node.Connection.ConnectionString
             ' The flag lives on the add-in, so the table menu is added once per add-in instance,
             ' not once per table node.
             If Not objSQLServer2005AddIn.TableMenuRegistered Then
@@ -126,7 +126,7 @@ Friend NotInheritable Class ObjectNode
             _name = node("Name").ToString()
             ' For a database node, the node's own name is the database name.
             _database = _name
-            _cnnStr = "Database=" + database + ";" + CType(node.Connection.ConnectionString, String)
+            _cnnStr = "Database=" + database + ";" + node.Connection.ConnectionString
             If Not objSQLServer2005AddIn.DBMenuRegistered Then
                 ' register menu
                 AddMenuItems(CType(node.GetService(GetType(IMenuHandler)), IMenuHandler), False)
@@ -152,7 +152,6 @@ Friend NotInheritable Class ObjectNode
         Dim menuItem As New SPGeneratorMenu(objSQLServer2005AddIn)
         menuItem.Text = strItemName
 
-        Dim objMenu As Object() = {"", menuItem}
         Try
             Dim item As HierarchyObject = CType(menuItemHandler, HierarchyObject)
             item.AddChild(strItemName, menuItem)
@@ -273,7 +272,7 @@ End Class
     ''' registers the table or database menu the first time such a node is selected.
     ''' </summary>
     Private Sub OnSelectionChanged(ByVal sender As Object, ByVal e As NodesChangedEventArgs)
-        Dim objectNode As ObjectNode = ObjectNode.GetInstanceOnSelectedNode(Me)
+        ObjectNode.GetInstanceOnSelectedNode(Me)
     End Sub
     Sub OnAddInsUpdate(ByRef custom As System.Array) Implements Extensibility.IDTExtensibility2.OnAddInsUpdate
     End Sub
@@ -290,9 +289,7 @@ End Class
         ' This must be set before the lines below, since ObjectExplorer.GetService reads the field
         ' through the property.
         _ObjectExplorer = ServiceCache.GetObjectExplorer()
-        Dim objService As IObjectExplorerEventProvider = Nothing
-        Dim serviceType As Type = GetType(IObjectExplorerEventProvider)
-        objService = CType(ObjectExplorer.GetService(serviceType), IObjectExplorerEventProvider)
+        Dim objService As IObjectExplorerEventProvider = CType(ObjectExplorer.GetService(GetType(IObjectExplorerEventProvider)), IObjectExplorerEventProvider)
         AddHandler objService.SelectionChanged, AddressOf OnSelectionChanged
     End Sub
 
