@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports System.IO
 Imports System.Text
-Imports DBStructure
+Imports braneRia.DBStructure
 Imports EnvDTE
 
 ''' <summary>
