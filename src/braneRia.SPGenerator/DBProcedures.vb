@@ -203,12 +203,12 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
         ' RemoveTableKeywords must not be Nothing, because Trim is called on it. The constructor
         ' sets it to an empty string for that reason.
         If _RemoveTableKeywords.Trim <> "" Then
-            Dim a1, i As Int32, strKeywords() As String
+            Dim topCount, i As Int32, strKeywords() As String
             strKeywords = GetKeyWords()
-            a1 = strKeywords.GetUpperBound(0)
+            topCount = strKeywords.GetUpperBound(0)
             Dim strPrimaryTable As String = strTableName
             'Remove known text found in all or most of the table names
-            For i = 0 To a1
+            For i = 0 To topCount
                 If Not String.IsNullOrEmpty(strKeywords(i)) Then
                     ' String.Replace is case-sensitive and removes every occurrence. Keywords are
                     ' applied in list order, so an earlier removal changes the text that later
@@ -260,7 +260,7 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
     Public Function GetUserPermissions(ByVal strPrefix As String, ByVal strSuffix As String, ByVal strTableName As String, ByVal ds As DataSet) As String
         Dim dr As DataRow
         Dim dv As DataView
-        Dim dr1 As DataRowView
+        Dim permRow As DataRowView
         Dim principalID As Int32
         Dim strGrant As New StringBuilder
         Dim strProcName As String = GetProcedureName(strPrefix, strSuffix, strTableName)
@@ -272,17 +272,17 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
             ' This sets the filter on the shared DefaultView of Tables(1), so that view stays
             ' filtered to the last principal after the method returns.
             dv.RowFilter = "principal_id = " & principalID
-            For Each dr1 In dv
+            For Each permRow In dv
                 ' A row with both grant and deny set produces only the GRANT, because deny is
                 ' tested only in the ElseIf.
-                If dr1("grant") = True Then
+                If permRow("grant") = True Then
                     strGrant.Append("GRANT ")
-                    strGrant.Append(dr1("permission").ToString.ToUpper)
+                    strGrant.Append(permRow("permission").ToString.ToUpper)
                     strGrant.Append(" ON ")
                     strGrant.Append(strProcName)
                     strGrant.Append(" TO ")
                     strGrant.Append(dr("name"))
-                    If dr1("withgrant") Then
+                    If permRow("withgrant") Then
                         ' WITH GRANT OPTION lets the grantee pass the permission on to others.
                         strGrant.Append(" WITH GRANT OPTION ")
                     End If
@@ -290,9 +290,9 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                     ' Each statement is followed by GO so that it runs as its own batch.
                     strGrant.Append("GO")
                     strGrant.AppendLine()
-                ElseIf dr1("deny") = True Then
+                ElseIf permRow("deny") = True Then
                     strGrant.Append("DENY ")
-                    strGrant.Append(dr1("permission").ToString.ToUpper)
+                    strGrant.Append(permRow("permission").ToString.ToUpper)
                     strGrant.Append(" ON ")
                     strGrant.Append(strProcName)
                     strGrant.Append(" TO ")
@@ -499,10 +499,10 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
     ''' <remarks></remarks>
     Private Function GetFromClauseForGet(ByVal dview As DataView, ByVal dviewParentTables As DataView, ByVal dviewParentColumns As DataView, ByVal FromClauseFor As String, ByVal strTableAlias As String) As String
         Dim strFromClause As New StringBuilder
-        Dim a1, i As Int32
-        Dim filterData As Boolean = False
+        Dim topCount, i As Int32
+        Dim lineBreakAdded As Boolean = False
 
-        a1 = dview.Count - 1
+        topCount = dview.Count - 1
         strFromClause.AppendLine("FROM ")
         ' The table in the FROM clause comes from the first metadata row, so dview must hold at
         ' least one row and every row must describe the same table. The other procedure types use
@@ -513,7 +513,7 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
             strFromClause.Append(strTableAlias)
 
         End If
-        For i = 0 To a1
+        For i = 0 To topCount
 
             'If getall procedure then get parent table details related to the column which has INCLUDEINGETALL flag enabled
             'If getsingle procedure then get parent table details related to the column which has INCLUDEINGETSINGLE flag enabled
@@ -526,7 +526,7 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                 dviewParentColumns.RowFilter = "CONSTRAINT_NAME = '" & dview(i)("CONSTRAINT_NAME").ToString.Replace("'", "''") & "'" & " AND INCLUDEINGETSINGLE = 1"
             End If
             If dviewParentColumns.Count > 0 Then
-                filterData = False
+                lineBreakAdded = False
                 ' Only parent table rows with a non-empty TableAlias match. When none match, the
                 ' join falls back to the parent table name.
                 dviewParentTables.RowFilter = "PRIMARYTABLE = '" & dviewParentColumns(0)("PRIMARYTABLE").ToString.Replace("'", "''") & "' And TableAlias <> ''"
@@ -612,19 +612,19 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                     strFromClause.Append(New DBStructure.DBStruct(_cnnStr).GetParentKeyInformation(CType(dview(i)("CONSTRAINT_NAME"), String)).Tables(0).Rows(0)("PrimaryKeyColumn"))
                 End If
 
-                ' filterData records whether a line break was already written after the latest
+                ' lineBreakAdded records whether a line break was already written after the latest
                 ' join. A join on the last row leaves it False, and so does a view with no joins
                 ' at all.
-                If i < a1 Then
+                If i < topCount Then
                     strFromClause.AppendLine(Chr(9))
-                    filterData = True
+                    lineBreakAdded = True
                 End If
             End If
 
         Next
         ' The FROM clause always ends with exactly one line break, whether or not the last row
         ' produced a join. The WHERE clause or GO that follows depends on that.
-        If Not filterData Then
+        If Not lineBreakAdded Then
             strFromClause.AppendLine()
         End If
         Return strFromClause.ToString
