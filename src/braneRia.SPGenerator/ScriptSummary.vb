@@ -217,12 +217,12 @@ Public Class ScriptSummary
         Dim drv As DataRowView
         Dim dr As DataRow
         Dim tableView As DataView
-        Dim nodePrefix As String
+        Dim nodeKey As String
         Dim tblName As String
         Dim IsPopulated As Boolean
         Dim principalID As Integer
         Dim userPermView As DataView
-        Dim userrule As String
+        Dim userName As String
         Dim userpermissionNode As Infragistics.Win.UltraWinTree.UltraTreeNode
         Dim permRow As DataRowView
 
@@ -342,41 +342,41 @@ Public Class ScriptSummary
                 ' distinct within the view.
                 tblName = drv.Item("TABLE_NAME")
                 utreeSummary.Nodes("summary").Nodes("tables").Nodes.Add(tblName, tblName)
-                nodePrefix = tblName & "insert"
+                nodeKey = tblName & "insert"
                 ' The CREATE_* columns are converted to Boolean at run time, so a DBNull value in
                 ' any of them throws here.
                 If drv.Item("CREATE_INSERT") Then
-                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodePrefix, "Insert: Yes")
+                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodeKey, "Insert: Yes")
                 Else
-                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodePrefix, "Insert: No")
+                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodeKey, "Insert: No")
                 End If
 
-                nodePrefix = tblName & "update"
+                nodeKey = tblName & "update"
                 If drv.Item("CREATE_UPDATE") Then
-                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodePrefix, "Update: Yes")
+                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodeKey, "Update: Yes")
                 Else
-                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodePrefix, "Update: No")
+                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodeKey, "Update: No")
                 End If
 
-                nodePrefix = tblName & "delete"
+                nodeKey = tblName & "delete"
                 If drv.Item("CREATE_DELETE") Then
-                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodePrefix, "Delete: Yes")
+                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodeKey, "Delete: Yes")
                 Else
-                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodePrefix, "Delete: No")
+                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodeKey, "Delete: No")
                 End If
 
-                nodePrefix = tblName & "getall"
+                nodeKey = tblName & "getall"
                 If drv.Item("CREATE_SELECT") Then
-                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodePrefix, "Select All: Yes")
+                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodeKey, "Select All: Yes")
                 Else
-                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodePrefix, "Select All: No")
+                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodeKey, "Select All: No")
                 End If
 
-                nodePrefix = tblName & "getsingle"
+                nodeKey = tblName & "getsingle"
                 If drv.Item("CREATE_SELECT_SINGLE") Then
-                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodePrefix, "Select Single: Yes")
+                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodeKey, "Select Single: Yes")
                 Else
-                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodePrefix, "Select Single: No")
+                    utreeSummary.Nodes("summary").Nodes("tables").Nodes(tblName).Nodes.Add(nodeKey, "Select Single: No")
                 End If
 
             Next
@@ -402,8 +402,8 @@ Public Class ScriptSummary
                 ' "(principal_id = 5) And (grant = 1 OR deny = 1)".
                 userPermView.RowFilter = "(principal_id = " & principalID.ToString & ") And (grant = 1 OR deny = 1)"
                 If userPermView.Count > 0 Then
-                    userrule = dr("name")
-                    utreeSummary.Nodes("summary").Nodes("userpermissions").Nodes.Add(userrule, userrule)
+                    userName = dr("name")
+                    utreeSummary.Nodes("summary").Nodes("userpermissions").Nodes.Add(userName, userName)
                     For Each permRow In userPermView
                         ' Grant is tested before deny, so a row with both grant and deny set to 1
                         ' shows as a grant. Withgrant only affects the label when grant is set.
@@ -411,11 +411,11 @@ Public Class ScriptSummary
                             ' Each child key is the user name followed by the permission, so "dbo"
                             ' with "EXECUTE" gives "dboEXECUTE". One user with the same permission
                             ' on two rows would give two nodes the same key.
-                            utreeSummary.Nodes("summary").Nodes("userpermissions").Nodes(userrule).Nodes.Add((userrule & permRow("permission")), permRow("permission") & ": Grant with Grant Option")
+                            utreeSummary.Nodes("summary").Nodes("userpermissions").Nodes(userName).Nodes.Add((userName & permRow("permission")), permRow("permission") & ": Grant with Grant Option")
                         ElseIf permRow("grant") AndAlso Not permRow("withgrant") Then
-                            utreeSummary.Nodes("summary").Nodes("userpermissions").Nodes(userrule).Nodes.Add((userrule & permRow("permission")), permRow("permission") & ": Grant")
+                            utreeSummary.Nodes("summary").Nodes("userpermissions").Nodes(userName).Nodes.Add((userName & permRow("permission")), permRow("permission") & ": Grant")
                         ElseIf permRow("deny") Then
-                            utreeSummary.Nodes("summary").Nodes("userpermissions").Nodes(userrule).Nodes.Add((userrule & permRow("permission")), permRow("permission") & ": Deny")
+                            utreeSummary.Nodes("summary").Nodes("userpermissions").Nodes(userName).Nodes.Add((userName & permRow("permission")), permRow("permission") & ": Deny")
                         End If
                         ' Every row that passes the filter has grant or deny set, so reaching this
                         ' line means one of the branches above added a node.

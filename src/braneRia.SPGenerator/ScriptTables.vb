@@ -86,7 +86,7 @@ Public Class ScriptTables
 
     Private Sub grdTables_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles grdTables.InitializeLayout
         ''Selected tables
-        Dim intTotalValue As Integer
+        Dim intLastColumn As Integer
 
         ' Band 0 columns are addressed by position, while ColumnsDisplay and ChangeProcSelection
         ' use keys. Positions 1 to 5 must stay CREATE_INSERT, CREATE_UPDATE, CREATE_SELECT,
@@ -144,10 +144,10 @@ Public Class ScriptTables
 
         ' Band 1 is matched by key. Any column not named below ends up hidden, and a band with no
         ' columns skips the loop.
-        intTotalValue = grdTables.DisplayLayout.Bands(1).Columns.Count - 1
+        intLastColumn = grdTables.DisplayLayout.Bands(1).Columns.Count - 1
         ' Any sort on the column rows is dropped, so they show in data order.
         grdTables.DisplayLayout.Bands(1).SortedColumns.Clear()
-        For i As Integer = 0 To intTotalValue
+        For i As Integer = 0 To intLastColumn
 
             Select Case grdTables.DisplayLayout.Bands(1).Columns(i).Key
                 Case "COLUMN_NAME"
@@ -205,7 +205,7 @@ Public Class ScriptTables
         grdTables.DisplayLayout.Bands(2).Columns(4).Hidden = True
         grdTables.DisplayLayout.Bands(2).Columns(5).Hidden = True
 
-        intTotalValue = grdTables.DisplayLayout.Bands(3).Columns.Count - 1
+        intLastColumn = grdTables.DisplayLayout.Bands(3).Columns.Count - 1
         ' Bands 2 and 3 are shown or hidden together. Both are needed only when a select procedure
         ' may be created.
         If _AllowGetAll = False AndAlso _AllowGetSingle = False Then
@@ -216,7 +216,7 @@ Public Class ScriptTables
             grdTables.DisplayLayout.Bands(3).Hidden = False
 
         End If
-        For i As Integer = 0 To intTotalValue
+        For i As Integer = 0 To intLastColumn
 
             Select Case grdTables.DisplayLayout.Bands(3).Columns(i).Key
                 Case "TABLE_NAME"
