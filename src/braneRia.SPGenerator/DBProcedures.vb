@@ -616,7 +616,7 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                 ' join. A join on the last row leaves it False, and so does a view with no joins
                 ' at all.
                 If i < topCount Then
-                    strFromClause.AppendLine(Chr(9))
+                    strFromClause.AppendLine(vbTab)
                     lineBreakAdded = True
                 End If
             End If
@@ -649,16 +649,16 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                     If strBuilder.ToString.Trim <> "" Then
                         strBuilder.Insert(strBuilder.Length - Environment.NewLine.Length, ",") 'Insert column comma separator (,) after the column written before.
                     End If
-                    strBuilder.Append(Chr(9) & Chr(9) & strColumnPrefix & "" & dview(colCount)("COLUMN_NAME"))
+                    strBuilder.Append(vbTab & vbTab & strColumnPrefix & dview(colCount)("COLUMN_NAME"))
                     strBuilder.AppendLine()
                 End If
             Else
                 If strGetColumnsFor = "getall" Then
                     If dview(colCount)("INCLUDEINGETALL") = 1 Then
                         If strBuilder.ToString.Trim <> "" Then
-                            strBuilder.Append(Chr(9) & ",")
+                            strBuilder.Append(vbTab & ",")
                         Else
-                            strBuilder.Append(Chr(9))
+                            strBuilder.Append(vbTab)
                         End If
                         If strTableAlias.Trim <> "" Then
                             strBuilder.Append(strTableAlias.Trim & "." & dview(colCount)("COLUMN_NAME"))
@@ -677,9 +677,9 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                     If CBool(dview(colCount)("INCLUDEINGETSINGLE")) Then
 
                         If strBuilder.ToString.Trim <> "" Then
-                            strBuilder.Append(Chr(9) & ",")
+                            strBuilder.Append(vbTab & ",")
                         Else
-                            strBuilder.Append(Chr(9))
+                            strBuilder.Append(vbTab)
                         End If
                         If strTableAlias.Trim <> "" Then
                             strBuilder.Append(strTableAlias.Trim & "." & dview(colCount)("COLUMN_NAME"))
@@ -744,7 +744,7 @@ Skiploop:   If dview(colCount)("ISPRIMARY") = 1 AndAlso (strParametersFor = "del
                     Else
                         GoTo Skipit
                     End If
-                    strBuilder.Append(Chr(9))
+                    strBuilder.Append(vbTab)
                     ' The tab is appended before the test, and Trim removes it again. The comma
                     ' therefore depends only on columns already written in this call, or on the
                     ' caller reporting that earlier columns precede.
@@ -788,7 +788,7 @@ Skipit:     'Column not included then skip it
                 If strBuilder.ToString.Trim <> "WHERE" Then
                     strBuilder.Append(" AND ")
                 End If
-                strBuilder.Append(Chr(9) & Chr(9))
+                strBuilder.Append(vbTab & vbTab)
                 strBuilder.Append(strColumnQualifier)
                 strBuilder.Append(dview(colCount)("COLUMN_NAME"))
                 strBuilder.Append(" = ")
@@ -812,7 +812,7 @@ Skipit:     'Column not included then skip it
                 If strBuilder.ToString.Trim <> "SET" Then
                     strBuilder.Insert(strBuilder.Length - Environment.NewLine.Length, ",") 'Insert column comma separator (,) after the column written before.
                 End If
-                strBuilder.Append(Chr(9) & Chr(9))
+                strBuilder.Append(vbTab & vbTab)
                 strBuilder.Append(dview(colCount)("COLUMN_NAME"))
                 strBuilder.Append(" = ")
                 strBuilder.Append("@")
