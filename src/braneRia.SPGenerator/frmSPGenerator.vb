@@ -605,7 +605,7 @@ Public Class frmSPGenerator
                 objStreamWriter.WriteLine()
                 objStreamWriter.Write(objDBProcs.GetDisclaimer)
                 objStreamWriter.WriteLine()
-                objStreamWriter.Write(strProcedure.ToString)
+                objStreamWriter.Write(strProcedure)
                 objStreamWriter.Flush()
             Finally
                 objStreamWriter.Dispose()
@@ -635,7 +635,7 @@ Public Class frmSPGenerator
             doc = _objSQLServer2005AddIn.ApplicationObject.ActiveDocument
             td = CType(doc.Object(""), EnvDTE.TextDocument)
             objEditPoint = td.EndPoint.CreateEditPoint()
-            objEditPoint.Insert(strProcedure.ToString)
+            objEditPoint.Insert(strProcedure)
 
 
         Else
@@ -647,7 +647,7 @@ Public Class frmSPGenerator
 
             strResult.AppendLine(objDBProcs.GetCopyrightComments)
             strResult.AppendLine(objDBProcs.GetDisclaimer)
-            strResult.AppendLine(strProcedure.ToString)
+            strResult.AppendLine(strProcedure)
 
             ' The text is never empty here because the header lines are always added, even though
             ' the script itself was already checked for content.
